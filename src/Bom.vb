@@ -465,11 +465,14 @@ Re:
 
     Private Declare Function GetWindowsDirectory Lib "kernel32.dll" Alias "GetWindowsDirectoryA" (ByVal lpBuffer As String, ByVal nSize As Integer) As Integer
     ''' <summary>
-    ''' These are the ANSI entry points, so characters outside the system code page may not
-    ''' round-trip.
+    ''' kernel32's profile functions, reached through the Kernel32 module.
     ''' </summary>
-    Private Declare Function OSGetPrivateProfileString Lib "kernel32" Alias "GetPrivateProfileStringA" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-    Private Declare Function OSWritePrivateProfileString Lib "kernel32" Alias "WritePrivateProfileStringA" (ByVal AppName As String, ByVal KeyName As String, ByVal keydefault As String, ByVal filename As String) As Short
+    Private Function OSGetPrivateProfileString(ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByRef lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+        Return Kernel32.GetPrivateProfileString(lpAppName, lpKeyName, lpDefault, lpReturnedString, nSize, lpFileName)
+    End Function
+    Private Function OSWritePrivateProfileString(ByVal AppName As String, ByVal KeyName As String, ByVal keydefault As String, ByVal filename As String) As Short
+        Return Kernel32.WritePrivateProfileString(AppName, KeyName, keydefault, filename)
+    End Function
 
 
     Public Function GetAttributeValue(ByRef varAttributes As Object, ByRef sPassedName As String) As String

@@ -34,7 +34,9 @@ Module ModDrawBOM
     Public Const BOMTagField As String = "P/N_1"
     Public Const sDefaultSortFields As String = "SIZE,ENDCOND,PIPELENGTH,SORT"
 
-    Public Declare Function ApiGetPrivateProfileSection Lib "kernel32.dll" Alias "GetPrivateProfileSectionA" (ByVal lpApplicationName As String, ByVal lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+    Public Function ApiGetPrivateProfileSection(ByVal lpApplicationName As String, ByRef lpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
+        Return Kernel32.GetPrivateProfileSection(lpApplicationName, lpReturnedString, nSize, lpFileName)
+    End Function
     Public Declare Function ApiGetPrivateProfileSectionNames Lib "kernel32.dll" Alias "GetPrivateProfileSectionNamesA" (ByVal llpReturnedString As String, ByVal nSize As Integer, ByVal lpFileName As String) As Integer
 
     Public ReadOnly Property ThisDrawing() As AcadDocument
