@@ -29,7 +29,7 @@ Public Class MainCommands
     Public Sub Initialize() Implements IExtensionApplication.Initialize
         Try
             ' For example, "C:\Addins\BelreLia.dll" gives the folder "C:\Addins".
-            Dim strPath = Assembly.GetExecutingAssembly().Location.Replace("\BelreLia.dll", "") 'MOD: added 1/15/2015
+            Dim strPath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) 'MOD: added 1/15/2015
 
             'MOD: update the support path property - no dupes allowed 4/23/2015
             With (ThisDrawing.Application.Preferences.Files)
@@ -91,7 +91,7 @@ Public Class MainCommands
             ' _lispLoaded is Shared, so the LISP file is queued for loading once per session
             ' rather than once per document. The flag is set only if queuing did not throw.
             If _lispLoaded = False Then
-                Dim strPath = Assembly.GetExecutingAssembly().Location.Replace("\BelreLia.dll", "") 'MOD: added 1/15/2015
+                Dim strPath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) 'MOD: added 1/15/2015
 
                 'MOD: update the support path property - no dupes allowed 4/23/2015
                 With (ThisDrawing.Application.Preferences.Files)
@@ -226,7 +226,7 @@ Public Class MainCommands
     Public Sub Vichelp()
         LoadLisp()
         ' The help file is expected in the same folder as the assembly.
-        System.Diagnostics.Process.Start(Assembly.GetExecutingAssembly().Location.Replace("\BelreLia.dll", "") & "\vic3D.chm")
+        System.Diagnostics.Process.Start(Path.Combine(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location), "vic3D.chm"))
     End Sub
 
     <CommandMethod("runbom")> _
