@@ -51,7 +51,9 @@ Module Host
 
         Do
             While Drawing.CommandQueue.Count > 0
-                Run(Drawing.CommandQueue.Dequeue())
+                Dim queued = Drawing.CommandQueue.Dequeue().Trim()
+                If Not queued.StartsWith("(") Then Console.WriteLine("Command: " & queued)
+                Run(queued)
             End While
             Console.Write("Command: ")
             Dim line = NextLine(True)
