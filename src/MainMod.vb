@@ -24,7 +24,7 @@ Module MainMod
     ''' XData application name under which the pipe length is stored on the info block.
     ''' </summary>
     Public Const RegappName As String = "VicPiping"
-    Public frmSettings As frmSettings = Nothing
+    Public frmSettings As frmSettings = ModBind.frmSettings
 
     Public bFillingOutDlg As Boolean
 

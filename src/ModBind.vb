@@ -178,8 +178,8 @@ Module ModBind
 
         ' Index 5 holds the full stored distance, and half of it is passed on.
         oDistance = oXDataArray(5) / 2
-        dRadius = oXDataArray(6)
-        oAngle = oXDataArray(7)
+        oAngle = oXDataArray(6)
+        dRadius = oXDataArray(7)
 
 
         ' If the xdata has no entries past index 7, or is not an array, this jumps straight to L0.

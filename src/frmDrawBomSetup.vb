@@ -275,6 +275,7 @@ cmdRemove_Error:
 
 	Private Sub lstView_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstView.SelectedIndexChanged
 		If lstView.SelectedItems.Count > 0 Then
+			sType = lstView.SelectedItems.Item(0).Tag
 			' The value shown and edited is the second subitem of the selected row.
 			txtValue.Text = lstView.SelectedItems.Item(0).SubItems(1).Text
 			cmdModLst.Enabled = True

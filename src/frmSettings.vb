@@ -9,7 +9,7 @@ Friend Class frmSettings
 	Dim oServiceCodes As ValItems
 	Dim bInitialized As Boolean
 	
-	Private Sub lstDesc_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+	Private Sub lstDesc_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lstDesc.SelectedIndexChanged
         On Error Resume Next
         Dim sDesc As String
         Dim sSortCode As String
@@ -157,13 +157,13 @@ Friend Class frmSettings
 
     Private Sub CopperDefaults()
 
-        GetComponentVariables("Copper.ini")
+        GetComponentVariables("COPPER.ini")
 
     End Sub
 
     Private Sub AWWADefaults()
 
-        GetComponentVariables("Awwa.ini")
+        GetComponentVariables("AWWA.ini")
 
     End Sub
 
