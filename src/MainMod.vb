@@ -24,7 +24,17 @@ Module MainMod
     ''' XData application name under which the pipe length is stored on the info block.
     ''' </summary>
     Public Const RegappName As String = "VicPiping"
-    Public frmSettings As frmSettings = ModBind.frmSettings
+    ''' <summary>
+    ''' The pipe dialog that ModBind holds, so that every pipe command shares one form.
+    ''' </summary>
+    Public Property frmSettings As frmSettings
+        Get
+            Return ModBind.frmSettings
+        End Get
+        Set(value As frmSettings)
+            ModBind.frmSettings = value
+        End Set
+    End Property
 
     Public bFillingOutDlg As Boolean
 

@@ -106,7 +106,7 @@ Friend Class frmSettings
 
         If Not bInitialized Then Exit Sub
 
-        bMetricSet = False
+        bMetricSet = optMetric.Checked
         ResetOptions()
 
     End Sub
@@ -115,7 +115,7 @@ Friend Class frmSettings
 
         If Not bInitialized Then Exit Sub
 
-        bMetricSet = True
+        bMetricSet = optMetric.Checked
         ResetOptions()
 
     End Sub

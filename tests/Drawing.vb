@@ -20,3 +20,29 @@ Friend Module Drawing
         Return Enumerable.Range(0, types.Length).Select(Function(i) CStr(types(i)) & ":" & Convert.ToString(values(i), Globalization.CultureInfo.InvariantCulture)).ToArray()
     End Function
 End Module
+
+''' <summary>
+''' Answers a dialog as a user would, once a form with the given title is shown.
+''' </summary>
+Friend Module Dialogs
+    Public Sub Answer(title As String, answer As Action(Of Form))
+        Dim timer As New Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = title)
+                                   If form Is Nothing Then Return
+                                   timer.Stop()
+                                   answer(form)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Closes a message box with the given title, keeping its text.</summary>
+    Public Function Dismiss(title As String) As Func(Of String)
+        Dim text As String = Nothing
+        Answer(title, Sub(box)
+                          text = CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                          box.Close()
+                      End Sub)
+        Return Function() text
+    End Function
+End Module
