@@ -331,7 +331,7 @@ Module ModDrawBOM
             If Not colBOMOutput Is Nothing Then
                 If colBOMOutput.Count > 0 Then
 
-                    sFilename = UCase(cadApp.DocumentManager.MdiActiveDocument.Name)
+                    sFilename = Path.Combine(Path.GetDirectoryName(cadApp.DocumentManager.MdiActiveDocument.Name), UCase(Path.GetFileName(cadApp.DocumentManager.MdiActiveDocument.Name)))
                     ' The text file takes the upper-cased document name with .DWG replaced, and
                     ' CreateTextFile overwrites an existing file.
                     sOUTPUTILEName = Replace(sFilename, ".DWG", ".TXT")
