@@ -3,7 +3,7 @@
 # ends with the line "N passed, N failed".
 cd "$(dirname "$0")" || exit 1
 bash stubs/install.sh || exit 1
-xvfb-run -a dotnet test tests/Tests.vbproj 2>&1 | tee test.log
+MSBUILDDISABLENODEREUSE=1 xvfb-run -a dotnet test tests/Tests.vbproj 2>&1 | tee test.log
 status=${PIPESTATUS[0]}
 summary=$(grep -E "^(Passed|Failed)!" test.log | tail -1)
 rm -f test.log

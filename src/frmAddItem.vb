@@ -10,12 +10,14 @@ Friend Class frmAddItem
     Public bok As Boolean
 
     Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         bok = False
         Me.Hide()
     End Sub
 
     Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
         ' Hides rather than closes, so the caller can still read bok and the three text boxes.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         bok = True
         Me.Hide()
     End Sub

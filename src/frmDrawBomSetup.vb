@@ -65,6 +65,7 @@ cmdAdd_Error:
 	Private Sub cmdCancel_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdCancel.Click
 		' Hide keeps the form and its fields alive so the caller can read bok and the values
 		' afterwards.
+		Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
 		bok = False
 		Me.Hide()
 	End Sub
@@ -93,6 +94,7 @@ cmdMod_Click_Error:
 	End Sub
 
 	Private Sub cmdOk_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOk.Click
+		Me.DialogResult = System.Windows.Forms.DialogResult.OK
 		bok = True
 		Call SaveColumns()
 		Me.Hide()

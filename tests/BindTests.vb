@@ -19,4 +19,26 @@ Public Class BindTests
         Call New MainCommands().UpdateInfoAfterBreak()
         Assert.Equal({"1001:VicPiping", "1005:110", "1005:4A0", "1005:112", "1005:113", "1040:120.5", "1040:0", "1040:1.1875", "1005:4A1", "1005:4A2"}, Drawing.XData(document, "100"))
     End Sub
+
+    <Fact>
+    Public Sub UpdateInfoAfterBreakWithoutTheOldLineLeavesTheXData()
+        Dim document = Drawing.Open("100", "999", "4A0,4A1")
+        Dim before = Drawing.XData(document, "100")
+        Call New MainCommands().UpdateInfoAfterBreak()
+        Assert.Equal(before, Drawing.XData(document, "100"))
+    End Sub
+
+    <Fact>
+    Public Sub BindBreakEntsNamesTheCylinderOnTheBreakLine()
+        Dim document = Drawing.Open("110", "211", "30.25")
+        Call New MainCommands().BindBreakEnts()
+        Assert.Equal({"1001:VicPiping", "1005:110", "1000:CYLINDER", "1040:30.25"}, Drawing.XData(document, "211"))
+    End Sub
+
+    <Fact>
+    Public Sub BindBreakLineEntsNamesTheMainEntityOnTheLine()
+        Dim document = Drawing.Open("100", "211")
+        Call New MainCommands().BindBreakLineEnts()
+        Assert.Equal({"1001:VicPiping", "1005:100", "1000:BREAKLINE"}, Drawing.XData(document, "211"))
+    End Sub
 End Class

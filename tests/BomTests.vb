@@ -137,4 +137,94 @@ Public Class BomTests
         Assert.Empty(OnLayer(document, "BomLayer"))
         Assert.NotNull(document.HandleToObject("110"))
     End Sub
+
+    Private Shared Sub ClickHeader(form As frmDrawBomSetup, column As Integer)
+        GetType(ListView).GetMethod("OnColumnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form.lv, {New ColumnClickEventArgs(column)})
+    End Sub
+
+    <Fact>
+    Public Sub SetupDialogAddsAndModifiesColumns()
+        Dim document = Drawing.Open()
+        Dialogs.Answer("Draw Bom Setup", Sub(f)
+                                            Dim form = CType(f, frmDrawBomSetup)
+                                            form.chkManualBubbles.Checked = False
+                                            form.CheckBoxBomOutPut.Checked = False
+                                            Dialogs.Answer("Add Item", Sub(a)
+                                                                          Dim add = CType(a, frmAddItem)
+                                                                          add.txtDesc.Text = "Weight"
+                                                                          add.txtAttName.Text = "WGHT"
+                                                                          add.txtWidth.Text = "2"
+                                                                          add.cmdOk.PerformClick()
+                                                                      End Sub)
+                                            form.cmdAdd.PerformClick()
+                                            ClickHeader(form, 0)
+                                            form.txtDesc.Text = "Count"
+                                            form.cmdMod.PerformClick()
+                                            form.cmdOk.PerformClick()
+                                        End Sub)
+        Call New MainCommands().DrawBOM()
+        Dim fields = ModDrawBOM.GetPrivateProfileSection("Fields", Folder & "BOMFields.ini")
+        Assert.Equal({"QUANTITY|Count|1", "SIZE|Size|1.5", "DESC|Description|8", "ENDCOND|End|1.5", "PIPELENGTH|Length|2", "SERVICE|SERVICE|2", "P/N_1|Code|2", "ITEM|Item|1", "WGHT|Weight|2"}, fields.Cast(Of String)())
+        Assert.Equal({"Count", "Size"}, Texts(document, "BomLayer").Take(2))
+    End Sub
+
+    <Fact>
+    Public Sub SetupDialogModifiesNumericSettingsOnlyWithNumbers()
+        Drawing.Open()
+        File.Delete(Folder & "ConfigBOM.ini")
+        Dim enabled As New List(Of Boolean)
+        Dialogs.Answer("Draw Bom Setup", Sub(f)
+                                            Dim form = CType(f, frmDrawBomSetup)
+                                            Dim rows = form.lstView.Items.Cast(Of ListViewItem)()
+                                            rows.First(Function(r) r.Text = "ItemHeight").Selected = True
+                                            form.txtValue.Text = "tall"
+                                            enabled.Add(form.cmdModLst.Enabled)
+                                            form.txtValue.Text = "0.75"
+                                            enabled.Add(form.cmdModLst.Enabled)
+                                            form.cmdModLst.PerformClick()
+                                            rows.First(Function(r) r.Text = "ItemHeight").Selected = False
+                                            rows.First(Function(r) r.Text = "BomLayer").Selected = True
+                                            form.txtValue.Text = "Table"
+                                            enabled.Add(form.cmdModLst.Enabled)
+                                            form.cmdModLst.PerformClick()
+                                            form.chkManualBubbles.Checked = False
+                                            form.CheckBoxBomOutPut.Checked = False
+                                            form.cmdOk.PerformClick()
+                                        End Sub)
+        Call New MainCommands().DrawBOM()
+        Assert.Equal({False, True, True}, enabled)
+        Assert.Equal("0.75", New Bom().GetKeyValue("ConfigBom", "ItemHeight"))
+        Assert.Equal("Table", New Bom().GetKeyValue("ConfigBom", "BomLayer"))
+    End Sub
+
+    <Fact>
+    Public Sub AddItemNeedsAllThreeFieldsAndANumericWidth()
+        Dim add As New frmAddItem
+        add.txtDesc.Text = "Weight"
+        add.txtAttName.Text = "WGHT"
+        Assert.False(add.cmdOk.Enabled)
+        add.txtWidth.Text = "wide"
+        Assert.False(add.cmdOk.Enabled)
+        add.txtWidth.Text = "2.5"
+        Assert.True(add.cmdOk.Enabled)
+        add.txtDesc.Text = ""
+        Assert.False(add.cmdOk.Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub IniSettingsAreMatchedWithoutCaseAndTrimmed()
+        Dim bom As New Bom
+        File.Delete(Folder & "ConfigBOM.ini")
+        bom.SetKeyValue("ConfigBom", "BomLayer", "Pipes")
+        bom.SetKeyValue("CONFIGBOM", "bomlayer", "  Table  ")
+        bom.SetKeyValue("Other", "BomLayer", "Elsewhere")
+        Assert.Equal("Table", bom.GetKeyValue("configbom", "BOMLAYER"))
+        Assert.Equal("", bom.GetKeyValue("ConfigBom", "Missing"))
+        Dim fieldsFile = Path.Combine(Path.GetTempPath(), "fields.ini")
+        IO.File.WriteAllLines(fieldsFile, {"[Fields]", "SIZE = SIZE|Size|6", "EMPTY=", "[Other]", "DESC=DESC|Description|25"})
+        Dim fields = ModDrawBOM.GetPrivateProfileSection("fields", fieldsFile)
+        Assert.Equal({"SIZE|Size|6"}, fields.Cast(Of String)())
+        Assert.Equal("SIZE|Size|6", fields("size"))
+        Assert.Empty(ModDrawBOM.GetPrivateProfileSection("Fields", fieldsFile & ".missing"))
+    End Sub
 End Class

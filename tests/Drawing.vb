@@ -31,7 +31,7 @@ Friend Module Dialogs
                                    Dim form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.Text = title)
                                    If form Is Nothing Then Return
                                    timer.Stop()
-                                   answer(form)
+                                   form.BeginInvoke(Sub() answer(form))
                                End Sub
         timer.Start()
     End Sub
