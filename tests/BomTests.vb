@@ -169,8 +169,8 @@ Public Class BomTests
     End Sub
 
     <Fact>
-    Public Sub SetupDialogModifiesNumericSettingsOnlyWithNumbers()
-        Drawing.Open()
+    Public Sub SetupDialogModifiesNumericSettingsOnlyWithNumbersAndPicksTheInsertPoint()
+        Drawing.Open("30,40,0")
         File.Delete(Folder & "ConfigBOM.ini")
         Dim enabled As New List(Of Boolean)
         Dialogs.Answer("Draw Bom Setup", Sub(f)
@@ -187,6 +187,7 @@ Public Class BomTests
                                             form.txtValue.Text = "Table"
                                             enabled.Add(form.cmdModLst.Enabled)
                                             form.cmdModLst.PerformClick()
+                                            form.cmdPick.PerformClick()
                                             form.chkManualBubbles.Checked = False
                                             form.CheckBoxBomOutPut.Checked = False
                                             form.cmdOk.PerformClick()
@@ -195,6 +196,7 @@ Public Class BomTests
         Assert.Equal({False, True, True}, enabled)
         Assert.Equal("0.75", New Bom().GetKeyValue("ConfigBom", "ItemHeight"))
         Assert.Equal("Table", New Bom().GetKeyValue("ConfigBom", "BomLayer"))
+        Assert.Equal("30,40,0", New Bom().GetKeyValue("ConfigBom", "BomHeaderInsert"))
     End Sub
 
     <Fact>
