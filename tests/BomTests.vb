@@ -19,6 +19,10 @@ Public Class BomTests
         Return OnLayer(document, layer).Where(Function(e) e.ObjectName = "AcDbText").Select(Function(e) e.TextString).ToArray()
     End Function
 
+    Private Shared Function BubbleCenters(document As AcadDocument) As String()
+        Return OnLayer(document, "BubbleLayer").Where(Function(e) e.ObjectName = "AcDbCircle").Select(Function(c) String.Join(",", CType(c.Center, Double()))).ToArray()
+    End Function
+
     Private Shared Sub SetAttribute(document As AcadDocument, handle As String, tag As String, value As String)
         CType(CType(document.HandleToObject(handle), AcadEntity).GetAttributes(), IEnumerable(Of AcadAttributeReference)).First(Function(a) a.TagString = tag).TextString = value
     End Sub
@@ -72,8 +76,7 @@ Public Class BomTests
         Dim document = Drawing.Open()
         DrawBom(document, False)
         Dim bubbles = OnLayer(document, "BubbleLayer")
-        Dim centers = bubbles.Where(Function(e) e.ObjectName = "AcDbCircle").Select(Function(c) String.Join(",", CType(c.Center, Double()))).ToArray()
-        Assert.Equal({"1.125,3,0", "-1.125,13,0", "1.125,23,0"}, centers)
+        Assert.Equal({"1.125,3,0", "-1.125,13,0", "1.125,23,0"}, BubbleCenters(document))
         Dim leader = bubbles.First(Function(e) e.ObjectName = "AcDbLine")
         Dim start = CType(leader.StartPoint, Double())
         Assert.Equal(1.0, Math.Sqrt((start(0) - 1.125) ^ 2 + (start(1) - 3) ^ 2), 6)
@@ -84,8 +87,7 @@ Public Class BomTests
     Public Sub ManualBubblesArePlacedAtThePickedPoints()
         Dim document = Drawing.Open("5,6,0", "7,8,0", "9,10,0")
         DrawBom(document, False, manual:=True)
-        Dim centers = OnLayer(document, "BubbleLayer").Where(Function(e) e.ObjectName = "AcDbCircle").Select(Function(c) String.Join(",", CType(c.Center, Double()))).ToArray()
-        Assert.Equal({"5,6,0", "7,8,0", "9,10,0"}, centers)
+        Assert.Equal({"5,6,0", "7,8,0", "9,10,0"}, BubbleCenters(document))
     End Sub
 
     <Fact>
