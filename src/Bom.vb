@@ -248,15 +248,15 @@ ErrSub:
                         sSize = GetAttributeValue(avarAttrs, "SIZE")
                         sSortVal = GetAttributeValue(avarAttrs, "SORT")
                         ' The merge key joins the values of every attribute whose tag is in
-                        ' oBomSortFields, in the block's attribute order, and then appends the
-                        ' pipe length. For example, SIZE "4" and P/N_1 "X7" with a length of 120.5
-                        ' give "4X7120.5".
+                        ' oBomSortFields, each followed by "|", in the block's attribute order,
+                        ' and then appends the pipe length. For example, SIZE "4" and P/N_1 "X7"
+                        ' with a length of 120.5 give "4|X7|120.5".
                         sKeySep = ""
                         For ctr = LBound(avarAttrs) To UBound(avarAttrs)
                             sAttrTag = avarAttrs(ctr).TagString
                             sAttrVal = avarAttrs(ctr).TextString
                             If InCollection(oBomSortFields, sAttrTag) Then
-                                sKeySep = sKeySep & sAttrVal
+                                sKeySep = sKeySep & sAttrVal & "|"
                             End If
                         Next
                         dLen = GetPipeLengthFromHandle(oBlock.Handle)
@@ -306,13 +306,13 @@ LoopMax:
         For ctr = 1 To mySortColl.Count
             CurItem = mySortColl.Item(ctr)
             If dMax = 0 Then
-                dMax = CShort(CurItem.SortCode)
+                dMax = CShort(Val(CurItem.SortCode))
                 tmpMaxItem = CurItem
                 sSortVal = CurItem.SortValue
             End If
 
-            If CShort(CurItem.SortCode) > dMax Then
-                dMax = CShort(CurItem.SortCode)
+            If CShort(Val(CurItem.SortCode)) > dMax Then
+                dMax = CShort(Val(CurItem.SortCode))
                 tmpMaxItem = CurItem
                 sSortVal = CurItem.SortValue
             End If

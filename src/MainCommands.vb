@@ -15,7 +15,7 @@ Public Class MainCommands
 
     Implements IExtensionApplication
     Dim _tbForm As New frmToolBar
-    Private Shared _lispLoaded As Boolean = False
+    Private Shared _lispLoaded As New List(Of Document)
 
     Public ReadOnly Property ThisDrawing() As Autodesk.AutoCAD.Interop.AcadDocument
         Get
@@ -88,9 +88,9 @@ Public Class MainCommands
 
     Public Sub LoadLisp()
         Try
-            ' _lispLoaded is Shared, so the LISP file is queued for loading once per session
-            ' rather than once per document. The flag is set only if queuing did not throw.
-            If _lispLoaded = False Then
+            ' Each document has its own LISP routines, so the LISP file is queued for loading once
+            ' per document. The document is noted only if queuing did not throw.
+            If Not _lispLoaded.Contains(Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument) Then
                 Dim strPath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) 'MOD: added 1/15/2015
 
                 'MOD: update the support path property - no dupes allowed 4/23/2015
@@ -102,7 +102,7 @@ Public Class MainCommands
                 ' The trailing space submits the expression. Quaretix.lsp is found by name through
                 ' the support path, so the folder must be added above before this load is queued.
                 Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.SendStringToExecute("(load ""Quaretix.lsp"") ", True, False, False)
-                _lispLoaded = True
+                _lispLoaded.Add(Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument)
             End If
         Catch ex As Exception
         End Try
@@ -125,7 +125,7 @@ Public Class MainCommands
             LoadLisp()
             MainMod.NewVicSettings()
         Catch ex As Exception
-            Trace.WriteLine(ex.Message & "\n" & ex.StackTrace)
+            Trace.WriteLine(ex.Message & vbCrLf & ex.StackTrace)
         End Try
     End Sub
 

@@ -66,6 +66,7 @@ Module MainMod
             frmSettings.DetailsFrame.Enabled = True
             frmSettings.frameModule.Enabled = True
             frmSettings.cmdOK.Enabled = True
+            frmSettings.bOkWasPicked = False
             frmSettings.ShowDialog()
             ' Returns keyboard focus to the drawing after the modal dialog closes.
             Autodesk.AutoCAD.Internal.Utils.SetFocusToDwgView()
@@ -176,11 +177,10 @@ Module MainMod
                     Dim vServices As Object
                     If Len(frmSettings.lstServices.Text) = 0 Then
                         frmSettings.lstServices.Text = " "
-                    Else
-                        ' List entries have the form "name=value"; only the name before the first
-                        ' "=" is stored in the attribute.
-                        vServices = Split(frmSettings.lstServices.Text, "=")
                     End If
+                    ' List entries have the form "name=value"; only the name before the first
+                    ' "=" is stored in the attribute.
+                    vServices = Split(frmSettings.lstServices.Text, "=")
                     vAux(i).TextString = vServices(0)
 
                 Case "USER_1"
@@ -272,6 +272,8 @@ Module MainMod
 
         frmSettings.Text = "Edit Quaretix Pipe Data"
         frmSettings.DetailsFrame.Enabled = True
+        frmSettings.cmdOK.Enabled = True
+        frmSettings.bOkWasPicked = False
         frmSettings.ShowDialog()
         If frmSettings.bOkWasPicked Then
 
@@ -336,7 +338,7 @@ Module MainMod
 
         frmSettings.Text = "Quaretix Pipe Data (Read-only)"
         ' These enabled states persist on the shared form; NewVicSettings sets all three back to
-        ' enabled.
+        ' enabled, and EditPipe the details and OK.
         frmSettings.DetailsFrame.Enabled = False
         frmSettings.frameModule.Enabled = False
         frmSettings.cmdOK.Enabled = False
@@ -369,7 +371,7 @@ Module MainMod
         '*****************************************************************************
         vAux = oEntity.GetAttributes()
         ' GetAttributes can return an empty array.
-        If UBound(vAux) < 0 Then Exit Sub
+        If UBound(vAux) < 0 Then bFillingOutDlg = False : Exit Sub
         For i = LBound(vAux) To UBound(vAux)
             sVar = vAux(i).TagString
             sValue = vAux(i).TextString

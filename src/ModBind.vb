@@ -139,6 +139,8 @@ Module ModBind
         If oCyl.ObjectName <> "AcDbBlockReference" Then Exit Sub
 
         If Not oCyl.HasAttributes Then Exit Sub
+        ' Without a length the cylinder could not be drawn again, so its parts are kept.
+        If Not IsNumeric(settingsForm.txtLength.Text) Then Exit Sub
 
         Dim oDataType As Object
         Dim oXDataArray As Object
@@ -196,8 +198,9 @@ Module ModBind
 L0:
         On Error Resume Next
 
-        ' Format is x,y,z|radius|distance|handle, for example "10,20,0|2|25|2F1".
-        sXDataParse = CStr(oPt(0)) & "," & CStr(oPt(1)) & "," & CStr(oPt(2)) & "|" & dRadius & "|" & oDistance & "|" & sHandle
+        ' Format is x,y,z|radius|distance|handle, for example "10,20,0|2|25|2F1", with a point as
+        ' the decimal separator whatever the regional settings.
+        sXDataParse = String.Format(Globalization.CultureInfo.InvariantCulture, "{0},{1},{2}|{3}|{4}|{5}", oPt(0), oPt(1), oPt(2), dRadius, oDistance, sHandle)
         ThisDrawing.SetVariable("users1", sXDataParse)
         sType = settingsForm.lstSize.Text
         sSize = settingsForm.oSizeList(sType)

@@ -78,13 +78,13 @@ Module ModDrawBOM
         sInfoFileName = oBom.WinFolder & BomFieldsFile
 
         'dont assume user has this so spoonfeed
-        If System.IO.File.Exists(sInfoFileName) Then
+        If Not System.IO.File.Exists(sInfoFileName) Then
             ' Each value is tag|header text|column width, the format the column loops below split
             ' on.
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "ITEM", "ITEM|Item|3")
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "SIZE", "SIZE|Size|6")
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "DESC", "DESC|Description|25")
-            oBom.SetKeyValueFields(ModDrawBOM.FieldSections, ModDrawBOM.BOMTagField, "P/N1|Piece Mark|8")
+            oBom.SetKeyValueFields(ModDrawBOM.FieldSections, ModDrawBOM.BOMTagField, "P/N_1|Piece Mark|8")
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "SERVICE", "SERVICE|Service|6")
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "WGHT", "WGHT|Weight|6")
             oBom.SetKeyValueFields(ModDrawBOM.FieldSections, "QUANTITY", "QUANTITY|Quantity|8")

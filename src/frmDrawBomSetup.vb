@@ -30,6 +30,7 @@ Friend Class frmDrawBomSetup
 
 
 		ClearValues()
+		frmAddItem = New frmAddItem
 		frmAddItem.ShowDialog()
 
 		If frmAddItem.bok Then
@@ -109,7 +110,7 @@ cmdMod_Click_Error:
 		Dim sIniFile As String
 
 		sIniFile = oBom.WinFolder & "BOMFields.ini"
-		Kill(sIniFile)
+		If IO.File.Exists(sIniFile) Then Kill(sIniFile)
 
 		oString = "[Fields]" & Environment.NewLine
 
@@ -141,9 +142,11 @@ cmdMod_Click_Error:
 		o.AllowNone = False
 
 		oRes = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor.GetPoint(o)
-		txtX.Text = oRes.Value.X.ToString
-		txtY.Text = oRes.Value.Y.ToString
-		txtZ.Text = oRes.Value.Z.ToString
+		If oRes.Status = PromptStatus.OK Then
+			txtX.Text = oRes.Value.X.ToString
+			txtY.Text = oRes.Value.Y.ToString
+			txtZ.Text = oRes.Value.Z.ToString
+		End If
 
 ' Reached on success as well as on error, so the form is always shown again.
 cmdPick_Click_Error:
@@ -280,7 +283,7 @@ cmdRemove_Error:
 			sType = lstView.SelectedItems.Item(0).Tag
 			' The value shown and edited is the second subitem of the selected row.
 			txtValue.Text = lstView.SelectedItems.Item(0).SubItems(1).Text
-			cmdModLst.Enabled = True
+			txtValue_TextChanged(txtValue, New System.EventArgs())
 		End If
 	End Sub
 

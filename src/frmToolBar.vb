@@ -63,6 +63,7 @@ Friend Class frmToolBar
     Private Sub cmdDrawPipe_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles cmdDrawPipe.Click
         Dim PipeCommand As String
         PipeCommand = "drawpipe" & Chr(32)
+        Autodesk.AutoCAD.Internal.Utils.SetFocusToDwgView()
         Call Core.Application.DocumentManager.MdiActiveDocument.SendStringToExecute(PipeCommand, True, False, False)
 
     End Sub

@@ -63,12 +63,22 @@ Public Class BomTests
     End Sub
 
     <Fact>
-    Public Sub CancelDrawsNothing()
+    Public Sub CancelDrawsNothingAndTheFirstRunWritesTheDefaultColumns()
         Dim document = Drawing.Open()
+        Dim fieldsFile = Folder & "BOMFields.ini"
+        File.Delete(fieldsFile)
         Dialogs.Answer("Draw Bom Setup", Sub(f) CType(f, frmDrawBomSetup).cmdCancel.PerformClick())
         Call New MainCommands().DrawBOM()
         Assert.Empty(OnLayer(document, "BomLayer"))
         Assert.Empty(OnLayer(document, "BubbleLayer"))
+        Dim fields = ModDrawBOM.GetPrivateProfileSection("Fields", fieldsFile)
+        Assert.Equal(8, fields.Count)
+        Assert.Equal("P/N_1|Piece Mark|8", fields(ModDrawBOM.BOMTagField))
+
+        File.WriteAllLines(fieldsFile, {"[Fields]", "SIZE=SIZE|Size|6"})
+        Dialogs.Answer("Draw Bom Setup", Sub(f) CType(f, frmDrawBomSetup).cmdCancel.PerformClick())
+        Call New MainCommands().DrawBOM()
+        Assert.Equal({"SIZE|Size|6"}, ModDrawBOM.GetPrivateProfileSection("Fields", fieldsFile).Cast(Of String)())
     End Sub
 
     <Fact>
@@ -110,6 +120,9 @@ Public Class BomTests
         SetAttribute(document, "300", "SORT", "20")
         rows = CType(bom.SortBlocks(), SortItems)
         Assert.Equal({"300", "100,200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).Handles_Renamed))
+        SetAttribute(document, "200", "SORT", "")
+        rows = CType(bom.SortBlocks(), SortItems)
+        Assert.Equal({"300", "100", "200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).Handles_Renamed))
     End Sub
 
     <Fact>
@@ -151,28 +164,33 @@ Public Class BomTests
                                             Dim form = CType(f, frmDrawBomSetup)
                                             form.chkManualBubbles.Checked = False
                                             form.CheckBoxBomOutPut.Checked = False
-                                            Dialogs.Answer("Add Item", Sub(a)
-                                                                          Dim add = CType(a, frmAddItem)
-                                                                          add.txtDesc.Text = "Weight"
-                                                                          add.txtAttName.Text = "WGHT"
-                                                                          add.txtWidth.Text = "2"
-                                                                          add.cmdOk.PerformClick()
-                                                                      End Sub)
-                                            form.cmdAdd.PerformClick()
+                                            Dialogs.Dismiss("BelreLia")
+                                            For Each column In {"Weight|WGHT", "User|USER_1"}
+                                                Dialogs.Answer("Add Item", Sub(a)
+                                                                              Dim add = CType(a, frmAddItem)
+                                                                              add.txtDesc.Text = column.Split("|"c)(0)
+                                                                              add.txtAttName.Text = column.Split("|"c)(1)
+                                                                              add.txtWidth.Text = "2"
+                                                                              add.cmdOk.PerformClick()
+                                                                          End Sub)
+                                                form.cmdAdd.PerformClick()
+                                            Next
                                             ClickHeader(form, 0)
                                             form.txtDesc.Text = "Count"
                                             form.cmdMod.PerformClick()
                                             form.cmdOk.PerformClick()
+                                            ' A dialog left disabled by a failed add is ended, so that the asserts tell.
+                                            If form.Visible Then form.DialogResult = DialogResult.Cancel
                                         End Sub)
         Call New MainCommands().DrawBOM()
         Dim fields = ModDrawBOM.GetPrivateProfileSection("Fields", Folder & "BOMFields.ini")
-        Assert.Equal({"QUANTITY|Count|1", "SIZE|Size|1.5", "DESC|Description|8", "ENDCOND|End|1.5", "PIPELENGTH|Length|2", "SERVICE|SERVICE|2", "P/N_1|Code|2", "ITEM|Item|1", "WGHT|Weight|2"}, fields.Cast(Of String)())
+        Assert.Equal({"QUANTITY|Count|1", "SIZE|Size|1.5", "DESC|Description|8", "ENDCOND|End|1.5", "PIPELENGTH|Length|2", "SERVICE|SERVICE|2", "P/N_1|Code|2", "ITEM|Item|1", "WGHT|Weight|2", "USER_1|User|2"}, fields.Cast(Of String)())
         Assert.Equal({"Count", "Size"}, Texts(document, "BomLayer").Take(2))
     End Sub
 
     <Fact>
     Public Sub SetupDialogModifiesNumericSettingsOnlyWithNumbersAndPicksTheInsertPoint()
-        Drawing.Open("30,40,0")
+        Drawing.Open("30,40,0", "")
         File.Delete(Folder & "ConfigBOM.ini")
         Dim enabled As New List(Of Boolean)
         Dialogs.Answer("Draw Bom Setup", Sub(f)
@@ -189,6 +207,7 @@ Public Class BomTests
                                             form.txtValue.Text = "Table"
                                             enabled.Add(form.cmdModLst.Enabled)
                                             form.cmdModLst.PerformClick()
+                                            form.cmdPick.PerformClick()
                                             form.cmdPick.PerformClick()
                                             form.chkManualBubbles.Checked = False
                                             form.CheckBoxBomOutPut.Checked = False

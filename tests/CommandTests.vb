@@ -45,7 +45,7 @@ Public Class CommandTests
     End Sub
 
     <Fact>
-    Public Sub LispCommandsLoadTheRoutinesOnceAndCallThem()
+    Public Sub LispCommandsLoadTheRoutinesOncePerDrawingAndCallThem()
         Dim document = Drawing.Open()
         Dim commands As New MainCommands()
         commands.DrawPipe()
@@ -55,10 +55,11 @@ Public Class CommandTests
         commands.Breakpipe()
         Dim handed = document.CommandQueue.Where(Function(c) Not c.StartsWith("(load")).ToArray()
         Assert.Equal({"(c:drawpipelp) ", "(c:runbomlp) ", "(c:dragbubblelp) ", "(c:viclibrarylp) ", "(c:breakpipelp) "}, handed)
-        Assert.InRange(document.CommandQueue.Where(Function(c) c = "(load ""Quaretix.lsp"") ").Count(), 0, 1)
-        Drawing.Open().CommandQueue.Clear()
+        Assert.Equal(1, document.CommandQueue.Where(Function(c) c = "(load ""Quaretix.lsp"") ").Count())
+        Dim second = Drawing.Open()
         commands.DrawPipe()
-        Assert.Equal({"(c:drawpipelp) "}, Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.AcadDocument.CommandQueue)
+        commands.DrawPipe()
+        Assert.Equal({"(load ""Quaretix.lsp"") ", "(c:drawpipelp) ", "(c:drawpipelp) "}, second.CommandQueue)
     End Sub
 
     <Fact>

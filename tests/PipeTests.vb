@@ -32,6 +32,10 @@ Public Class PipeTests
         Assert.Equal(175.0, document.GetVariable("USERR1"))
         Assert.Equal(36.5, document.GetVariable("USERR2"))
 
+        Dialogs.Answer("New Quaretix Pipe Data", Sub(f) f.Close())
+        Call New MainCommands().LoadLayerManager()
+        Assert.Equal(CShort(0), document.GetVariable("USERI1"))
+
         Dialogs.Answer("New Quaretix Pipe Data", Sub(f) CType(f, frmSettings).cmdCancel.PerformClick())
         Call New MainCommands().LoadLayerManager()
         Assert.Equal(CShort(0), document.GetVariable("USERI1"))
@@ -58,17 +62,26 @@ Public Class PipeTests
 
     <Fact>
     Public Sub EditPipeRewritesTheAttributesAndHandsTheCylinderToLisp()
-        Dim document = Drawing.Open("110")
+        Dim document = Drawing.Open("110", "110", "110")
         Dim moduleEnabled As Boolean = True, service As String = Nothing
-        Dialogs.Answer("Edit Quaretix Pipe Data", Sub(f)
-                                                     Dim form = CType(f, frmSettings)
-                                                     moduleEnabled = form.frameModule.Enabled
-                                                     service = form.lstServices.Text
-                                                     form.txtWeight.Text = "4.1"
-                                                     form.txtLength.Text = "100"
-                                                     form.cmdOK.PerformClick()
-                                                 End Sub)
-        Call New MainCommands().EditPipe()
+        Dim edit = Sub(weight As String, length As String, ok As Boolean)
+                       Dialogs.Answer("Edit Quaretix Pipe Data", Sub(f)
+                                                                    Dim form = CType(f, frmSettings)
+                                                                    moduleEnabled = form.frameModule.Enabled
+                                                                    service = form.lstServices.Text
+                                                                    form.txtWeight.Text = weight
+                                                                    form.txtLength.Text = length
+                                                                    If ok Then form.cmdOK.PerformClick() Else form.Close()
+                                                                End Sub)
+                       Call New MainCommands().EditPipe()
+                   End Sub
+        ' Without a length the parts stay; a dialog closed from its title bar changes nothing.
+        edit("4.1", "", True)
+        Assert.NotNull(document.HandleToObject("110"))
+        Assert.Empty(document.CommandQueue.Where(Function(c) c.StartsWith("(RedrawCylinder)")))
+        edit("9", "100", False)
+        Assert.Equal("4.1", Attribute(document, "100", "WGHT"))
+        edit("4.1", "100", True)
         Assert.False(moduleEnabled)
         Assert.Equal("Chilled Water=CHW", service)
         Assert.Equal("4.1", Attribute(document, "100", "WGHT"))
@@ -99,11 +112,22 @@ Public Class PipeTests
         Assert.Equal("0,10,0|1.1875|60.25|200", document.GetVariable("USERS1"))
         Assert.Equal(120.5, document.GetVariable("USERR2"))
         Assert.Contains("(RedrawCylinder)" & vbCr, document.CommandQueue)
+
+        ' The point handed to LISP keeps its decimal point under any regional settings.
+        document = Drawing.Open("211")
+        Dim culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Call New MainCommands().MendPipe()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+        Assert.Equal("0,10,0|1.1875|60.25|200", document.GetVariable("USERS1"))
     End Sub
 
     <Fact>
     Public Sub PipePropertiesShowsThePipeReadOnly()
-        Dim document = Drawing.Open("300")
+        Dim document = Drawing.Open("300", "200", "200")
         Dim shown As String = Nothing
         Dialogs.Answer("Quaretix Pipe Data (Read-only)", Sub(f)
                                                             Dim form = CType(f, frmSettings)
@@ -113,6 +137,18 @@ Public Class PipeTests
         Call New MainCommands().PipeProperties()
         Assert.Equal("4""|60|Fire Protection=FP|False|False|False", shown)
         Assert.NotNull(document.HandleToObject("310"))
+
+        ' EditPipe can be confirmed after PipeProperties, also for a pipe without a stored length.
+        CType(document.HandleToObject("200"), Common.AcadEntity).SetXData(New Short() {1001}, New Object() {"VicPiping"})
+        Dialogs.Answer("Quaretix Pipe Data (Read-only)", Sub(f) CType(f, frmSettings).cmdCancel.PerformClick())
+        Call New MainCommands().PipeProperties()
+        Dim okEnabled As Boolean
+        Dialogs.Answer("Edit Quaretix Pipe Data", Sub(f)
+                                                     okEnabled = CType(f, frmSettings).cmdOK.Enabled
+                                                     CType(f, frmSettings).cmdCancel.PerformClick()
+                                                 End Sub)
+        Call New MainCommands().EditPipe()
+        Assert.True(okEnabled)
     End Sub
 
     <Fact>

@@ -95,7 +95,13 @@ Namespace Autodesk.AutoCAD.EditorInput
         End Sub
     End Class
 
+    Public Enum PromptStatus
+        OK
+        Cancel
+    End Enum
+
     Public Class PromptPointResult
+        Public Property Status As PromptStatus
         Public Property Value As Geometry.Point3d
     End Class
 
@@ -105,9 +111,15 @@ Namespace Autodesk.AutoCAD.EditorInput
             _document = document
         End Sub
 
+        ''' <summary>Reads a point; an empty answer gives the status Cancel and the point (0,0,0).</summary>
         Public Function GetPoint(options As PromptPointOptions) As PromptPointResult
-            Dim p = CType(_document.AcadDocument.Utility.GetPoint(, options.Message), Double())
-            Return New PromptPointResult With {.Value = New Geometry.Point3d(p(0), p(1), p(2))}
+            Dim p As Double()
+            Try
+                p = CType(_document.AcadDocument.Utility.GetPoint(, options.Message), Double())
+            Catch ex As OperationCanceledException
+                Return New PromptPointResult With {.Status = PromptStatus.Cancel}
+            End Try
+            Return New PromptPointResult With {.Status = PromptStatus.OK, .Value = New Geometry.Point3d(p(0), p(1), p(2))}
         End Function
     End Class
 End Namespace
