@@ -62,7 +62,7 @@ Friend Class Bom
             End If
         Next
     End Sub
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         oBItems = Nothing
     End Sub
 
@@ -268,7 +268,7 @@ ErrSub:
                             ' handles build up as a comma-separated list.
                             If InSortCollection(mySortColl, sKeySep) Then
                                 objMaxItem = mySortColl.Item(sKeySep)
-                                objMaxItem.Handles_Renamed = objMaxItem.Handles_Renamed & "," & oEnt.Handle
+                                objMaxItem.BlockHandles = objMaxItem.BlockHandles & "," & oEnt.Handle
                             Else
                                 mySortColl.Add(sKeySep, oEnt.Handle, avarAttrs, sSortVal, sSize, sKeySep)
                             End If
@@ -319,7 +319,7 @@ LoopMax:
         Next
         ' With no blocks collected, tmpMaxItem is Nothing. The failing access is skipped under
         ' Resume Next and the result stays empty.
-        objOrderSortItems.Add(tmpMaxItem.SortValue, tmpMaxItem.Handles_Renamed, tmpMaxItem.InfoAttributes, tmpMaxItem.SortCode, tmpMaxItem.SortSize, tmpMaxItem.SortValue)
+        objOrderSortItems.Add(tmpMaxItem.SortValue, tmpMaxItem.BlockHandles, tmpMaxItem.InfoAttributes, tmpMaxItem.SortCode, tmpMaxItem.SortSize, tmpMaxItem.SortValue)
         ' Remove uses SortValue as the key, so this only shrinks the collection while each item's
         ' SortValue equals the key it was added under. Otherwise the Count never drops and LoopMax
         ' repeats.
@@ -402,7 +402,7 @@ Re:
         For Each objVAL In objOriginalSortColl.Items
             objStartCollection = objVAL.Value
             For Each CurItem In objStartCollection
-                objPlaceColl.Add(CurItem.SortValue, CurItem.Handles_Renamed, CurItem.InfoAttributes, CurItem.SortCode, CurItem.SortSize, CurItem.SortValue)
+                objPlaceColl.Add(CurItem.SortValue, CurItem.BlockHandles, CurItem.InfoAttributes, CurItem.SortCode, CurItem.SortSize, CurItem.SortValue)
             Next
         Next
 

@@ -314,7 +314,7 @@ Module ModDrawBOM
 
             If bCreateBOMOutputFile Then colBOMOutput.Add(sBomFileInfo)
 
-            varHandles = oSortItem.Handles_Renamed
+            varHandles = oSortItem.BlockHandles
             varHandle = Split(varHandles, ",")
 
             ' Every block handle in the group gets its own bubble, all with the same item number.
@@ -413,12 +413,12 @@ l_Error:
             Case "ITEM", "ITEMCOUNT", "ID"
                 Return CStr(dItemCount)
             Case "QUANTITY", "AMOUNT", "COUNT", "SORTCOUNT"
-                sBlocksHandles = oSortItem.Handles_Renamed
+                sBlocksHandles = oSortItem.BlockHandles
                 varBlocksHandles = Split(sBlocksHandles, ",")
                 ' The quantity is the number of comma-separated handles in the group.
                 Return CStr(UBound(varBlocksHandles) + 1)
             Case "PIPELENGTH"
-                sBlocksHandles = oSortItem.Handles_Renamed
+                sBlocksHandles = oSortItem.BlockHandles
                 varBaseHandle = Split(sBlocksHandles, ",")
                 ' Pipe length is read from the first handle only. Zero or less gives an empty
                 ' cell.

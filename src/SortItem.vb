@@ -4,7 +4,7 @@
 Friend Class SortItem
     Public SortValue As String
     ''' <summary>Comma-separated handles of the blocks in this row.</summary>
-    Public Handles_Renamed As String
+    Public BlockHandles As String
     Public InfoAttributes As Object
     Public SortCode As String
     Public SortSize As String

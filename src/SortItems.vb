@@ -4,10 +4,10 @@
 Friend Class SortItems
     Private mCol As New Collection
 
-    Public Function Add(ByVal SortValue As String, ByVal Handles_Renamed As String, ByVal InfoAttributes As Object, ByVal SortCode As String, ByVal SortSize As String, Optional ByVal sKey As String = "") As SortItem
+    Public Function Add(ByVal SortValue As String, ByVal BlockHandles As String, ByVal InfoAttributes As Object, ByVal SortCode As String, ByVal SortSize As String, Optional ByVal sKey As String = "") As SortItem
         Dim objNewMember As New SortItem
         objNewMember.SortValue = SortValue
-        objNewMember.Handles_Renamed = Handles_Renamed
+        objNewMember.BlockHandles = BlockHandles
         objNewMember.InfoAttributes = InfoAttributes
         objNewMember.SortCode = SortCode
         objNewMember.SortSize = SortSize

@@ -115,14 +115,14 @@ Public Class BomTests
         Dim bom As New Bom
         bom.SetBomSortFields(sDefaultSortFields)
         Dim rows = CType(bom.SortBlocks(), SortItems)
-        Assert.Equal({"200", "100", "300"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).Handles_Renamed))
+        Assert.Equal({"200", "100", "300"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).BlockHandles))
         SetAttribute(document, "100", "SIZE", "2""")
         SetAttribute(document, "300", "SORT", "20")
         rows = CType(bom.SortBlocks(), SortItems)
-        Assert.Equal({"300", "100,200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).Handles_Renamed))
+        Assert.Equal({"300", "100,200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).BlockHandles))
         SetAttribute(document, "200", "SORT", "")
         rows = CType(bom.SortBlocks(), SortItems)
-        Assert.Equal({"300", "100", "200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).Handles_Renamed))
+        Assert.Equal({"300", "100", "200"}, Enumerable.Range(1, rows.Count).Select(Function(i) rows(i).BlockHandles))
     End Sub
 
     <Fact>
