@@ -58,15 +58,15 @@ Public Class MainCommands
             ' Menus are loaded and shown only while the active profile's name contains "VIC".
             If ThisDrawing.Application.Preferences.Profiles.ActiveProfile.ToUpper.Contains("VIC") Then
                 'load CUI and menu section
-                Dim bCuiExists As Boolean = True
+                Dim bCuiMissing As Boolean = True
                 For Each gr As Autodesk.AutoCAD.Interop.AcadMenuGroup In ThisDrawing.Application.MenuGroups
                     If gr.Name.ToUpper = "QUARETIX" Then
-                        bCuiExists = False
+                        bCuiMissing = False
                     End If
                 Next
                 ' The CUI is loaded only when no menu group named QUARETIX was found, which avoids
                 ' loading the group twice.
-                If bCuiExists Then Call CType(ThisDrawing.Application.MenuGroups, Autodesk.AutoCAD.Interop.IAcadMenuGroups).Load(strPath + "\QUARETIX.cui")
+                If bCuiMissing Then Call CType(ThisDrawing.Application.MenuGroups, Autodesk.AutoCAD.Interop.IAcadMenuGroups).Load(strPath + "\QUARETIX.cui")
                 'MOD: formally loaded the CUI in previous block we have to make the menus visible
                 For Each g As Autodesk.AutoCAD.Interop.AcadMenuGroup In ThisDrawing.Application.MenuGroups
                     If g.Name.ToUpper = "QUARETIX" Then

@@ -60,7 +60,7 @@ Module ModDrawBOM
         Dim oSortItems As SortItems
         Dim oText As AcadText
         Dim oBomText As Object
-        Dim varAttributes, varHandles, varSortedAttributes, varHandle, varData As Object
+        Dim varAttributes, varHandles, varColumnInsert, varHandle, varData As Object
         Dim sLine As String
         Dim i As Object
         Dim fso, tsBOMOutput As Object
@@ -178,13 +178,13 @@ Module ModDrawBOM
         oLine = ThisDrawing.ModelSpace.AddLine(dthirdInsert, dSecondInsert)
         oLine.Layer = oBom.sBOMLayerName
 
-        varSortedAttributes = VB6.CopyArray(dthirdInsert)
+        varColumnInsert = VB6.CopyArray(dthirdInsert)
         dFirstInsert = VB6.CopyArray(dthirdInsert)
 
         'make horz lines for header
         dFirstInsert(1) = dFirstInsert(1) - oBom.dHeadHgt
 
-        oLine = ThisDrawing.ModelSpace.AddLine(varSortedAttributes, dFirstInsert)
+        oLine = ThisDrawing.ModelSpace.AddLine(varColumnInsert, dFirstInsert)
         oLine.Layer = oBom.sBOMLayerName
 
         dPoint2 = VB6.CopyArray(dFirstInsert)
@@ -212,7 +212,7 @@ Module ModDrawBOM
             ' aligned on their middle.
             If oBom.sHeaderTextJustification = "CENTER" Then
                 dHalfWidth = dWidth / 2
-                oBomText = ThisDrawing.Utility.PolarPoint(varSortedAttributes, 0, dHalfWidth)
+                oBomText = ThisDrawing.Utility.PolarPoint(varColumnInsert, 0, dHalfWidth)
                 oBomText = ThisDrawing.Utility.PolarPoint(oBomText, DownRadian270, oBom.dHeadHgt / 2)
                 varHandles = oBomText
                 oText = ThisDrawing.ModelSpace.AddText(sCurrentInfoAttr, oBomText, oBom.dHeaderTextHeight)
@@ -225,10 +225,10 @@ Module ModDrawBOM
             oText.StyleName = oBom.sBomHeaderStyleName
 
             'put down one symbol height + 1 vert
-            varSortedAttributes = ThisDrawing.Utility.PolarPoint(varSortedAttributes, 0, dWidth)
+            varColumnInsert = ThisDrawing.Utility.PolarPoint(varColumnInsert, 0, dWidth)
             ' Next insert point start to start a symbol height
-            dFirstInsert = ThisDrawing.Utility.PolarPoint(varSortedAttributes, DownRadian270, oBom.dHeadHgt)
-            oLine = ThisDrawing.ModelSpace.AddLine(varSortedAttributes, dFirstInsert)
+            dFirstInsert = ThisDrawing.Utility.PolarPoint(varColumnInsert, DownRadian270, oBom.dHeadHgt)
+            oLine = ThisDrawing.ModelSpace.AddLine(varColumnInsert, dFirstInsert)
             oLine.Layer = oBom.sBOMLayerName
             dPoint2 = VB6.CopyArray(dFirstInsert)
             dPoint2(0) = dPoint2(0) + oBom.dTextHeight
@@ -247,7 +247,7 @@ Module ModDrawBOM
             ' Each row starts again at the table's left edge, one item height below the previous
             ' row.
             dFirstInsert(0) = dthirdInsert(0)
-            varSortedAttributes = VB6.CopyArray(dFirstInsert)
+            varColumnInsert = VB6.CopyArray(dFirstInsert)
             dFirstInsert(1) = dFirstInsert(1) - oBom.dItemHgt
 
             dthirdInsert(1) = dFirstInsert(1)
@@ -258,7 +258,7 @@ Module ModDrawBOM
             oLine.Layer = oBom.sBOMLayerName
 
             'make vert lines
-            oLine = ThisDrawing.ModelSpace.AddLine(varSortedAttributes, dFirstInsert)
+            oLine = ThisDrawing.ModelSpace.AddLine(varColumnInsert, dFirstInsert)
             oLine.Layer = oBom.sBOMLayerName
 
             dPoint2 = VB6.CopyArray(dFirstInsert)
@@ -300,10 +300,10 @@ Module ModDrawBOM
 
                 dWidth = sCurrentDataAttr
 
-                varSortedAttributes = ThisDrawing.Utility.PolarPoint(varSortedAttributes, 0, dWidth)
-                dFirstInsert = ThisDrawing.Utility.PolarPoint(varSortedAttributes, DownRadian270, oBom.dItemHgt)
+                varColumnInsert = ThisDrawing.Utility.PolarPoint(varColumnInsert, 0, dWidth)
+                dFirstInsert = ThisDrawing.Utility.PolarPoint(varColumnInsert, DownRadian270, oBom.dItemHgt)
 
-                oLine = ThisDrawing.ModelSpace.AddLine(varSortedAttributes, dFirstInsert)
+                oLine = ThisDrawing.ModelSpace.AddLine(varColumnInsert, dFirstInsert)
                 oLine.Layer = oBom.sBOMLayerName
 
                 dPoint2 = VB6.CopyArray(dFirstInsert)
@@ -470,7 +470,7 @@ l_Error:
         Dim sBubblePath As String
         Dim varAttributes As Object
         Dim idx As Short
-        Dim vAttributes(2) As Double
+        Dim vInsPt1(2) As Double
         Dim vInsPt2(2) As Double
         On Error GoTo l_Error
 
@@ -483,14 +483,14 @@ l_Error:
         sBubblePath = String.Concat(oBom.sPathToBubble, oBom.sBubbleName)
 
         varOrigin = oEntity.InsertionPoint
-        vAttributes(0) = varOrigin(0)
-        vAttributes(1) = varOrigin(1)
-        vAttributes(2) = varOrigin(2)
+        vInsPt1(0) = varOrigin(0)
+        vInsPt1(1) = varOrigin(1)
+        vInsPt1(2) = varOrigin(2)
 
         'for now make second point at an offset
-        vInsPt2(0) = vAttributes(0) + oBom.dBubbleOffsetInc
-        vInsPt2(1) = vAttributes(1) + oBom.dBubbleDistance
-        vInsPt2(2) = vAttributes(2)
+        vInsPt2(0) = vInsPt1(0) + oBom.dBubbleOffsetInc
+        vInsPt2(1) = vInsPt1(1) + oBom.dBubbleDistance
+        vInsPt2(2) = vInsPt1(2)
 
         If oBom.dBubbleOffsetInc > 0 Then
             oBom.dBubbleOffsetInc = oBom.dBubbleOffsetInc * -1
@@ -543,7 +543,7 @@ l_Error:
         End If
         ' The leader runs from the bubble centre to the fitting. Its start is then moved one
         ' radius along its own angle, so it begins at the bubble edge and not at the centre.
-        oEnt = ThisDrawing.ModelSpace.AddLine(vInsPt2, vAttributes)
+        oEnt = ThisDrawing.ModelSpace.AddLine(vInsPt2, vInsPt1)
         dAng = oEnt.Angle
 
         varOutPoint = ThisDrawing.Utility.PolarPoint(vInsPt2, dAng, dModulus)
