@@ -343,7 +343,6 @@ Build2:
                 objVCOLL.Add(CurItem)
                 objCOLL.Add(sValName, objVCOLL, sValName)
             Else
-                vIsTrueFalse = False
                 vIsTrueFalse = ValInCollection(objCOLL, sValName)
                 If vIsTrueFalse Then
                     ' Value returns the group's Collection itself, so adding to it updates the

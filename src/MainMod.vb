@@ -100,10 +100,8 @@ Module MainMod
 
     Public Sub UpdateAttributeFromAutoCAD()
         On Error Resume Next
-        Dim vAux As Object
         Dim sHandle As String
-        vAux = ThisDrawing.GetVariable("users1")
-        sHandle = vAux
+        sHandle = ThisDrawing.GetVariable("users1")
         UpdateAttribute(sHandle)
     End Sub
     Private Sub UpdateAttribute(ByRef sHandle As String)

@@ -214,10 +214,9 @@ Module ModDrawBOM
                 dHalfWidth = dWidth / 2
                 oBomText = ThisDrawing.Utility.PolarPoint(varColumnInsert, 0, dHalfWidth)
                 oBomText = ThisDrawing.Utility.PolarPoint(oBomText, DownRadian270, oBom.dHeadHgt / 2)
-                varHandles = oBomText
                 oText = ThisDrawing.ModelSpace.AddText(sCurrentInfoAttr, oBomText, oBom.dHeaderTextHeight)
                 oText.Alignment = AcAlignment.acAlignmentMiddleCenter
-                oText.TextAlignmentPoint = varHandles
+                oText.TextAlignmentPoint = oBomText
             Else
                 oText = ThisDrawing.ModelSpace.AddText(sCurrentInfoAttr, dPoint2, oBom.dHeaderTextHeight)
             End If

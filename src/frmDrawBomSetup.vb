@@ -48,8 +48,6 @@ Friend Class frmDrawBomSetup
 		If Len(sDesc) = 0 Or Len(sAttName) = 0 Or Len(sWidth) = 0 Then Exit Sub
 
 
-		tmpListView = New ColumnHeader
-
 		' 100 is only the on-screen pixel width. The BOM width travels in Tag.
 		tmpListView = lv.Columns.Add(sDesc, 100)
 
@@ -122,7 +120,6 @@ cmdMod_Click_Error:
 
 		IO.File.WriteAllText(sIniFile, oString)
 
-		oColumns = New Collection()
 		oColumns = GetPrivateProfileSection("Fields", sIniFile)
 
 	End Sub

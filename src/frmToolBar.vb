@@ -106,8 +106,8 @@ Friend Class frmToolBar
     Private Sub SaveSizeOfDialog()
         ' Stored in twips under "BOM"/"FloatingTool"; SetDefaults converts the values back to
         ' pixels.
-        Call SaveSetting("BOM", "FloatingTool", "PropTop", CStr(PixelsToTwipsY(CDbl(Me.Top))))
-        Call SaveSetting("BOM", "FloatingTool", "PropLeft", CStr(PixelsToTwipsX(CDbl(Me.Left))))
+        Call SaveSetting("BOM", "FloatingTool", "PropTop", CStr(PixelsToTwipsY(Me.Top)))
+        Call SaveSetting("BOM", "FloatingTool", "PropLeft", CStr(PixelsToTwipsX(Me.Left)))
     End Sub
 
     Public Sub SetDefaults()
@@ -115,12 +115,10 @@ Friend Class frmToolBar
         ' an error.
         On Error Resume Next
         Dim TempResult As String
-        TempResult = ""
         TempResult = GetSetting("BOM", "FloatingTool", "PropTop", "")
         If Len(TempResult) > 0 Then
             Me.Top = TwipsToPixelsY(CSng(TempResult))
         End If
-        TempResult = ""
         TempResult = GetSetting("BOM", "FloatingTool", "PropLeft", "")
         If Len(TempResult) > 0 Then
             Me.Left = TwipsToPixelsX(CSng(TempResult))
