@@ -98,7 +98,7 @@ Friend Class Bom
                     oBlock = oEnt
                     ' Only attributed blocks on layer VIC_INFO are collected, whatever the case of
                     ' the layer name.
-                    If UCase(oBlock.Layer) = "VIC_INFO" And oBlock.HasAttributes Then
+                    If UCase(oBlock.Layer) = InfoLayer And oBlock.HasAttributes Then
                         CurItem = New BomItem
 
                         aobjProperties = oBlock.GetAttributes
@@ -234,7 +234,7 @@ ErrSub:
                         ' Only the first attribute's layer is checked. Blocks whose attribute is
                         ' on another layer still pass when the block is named INFO.
                         Select Case UCase(avarAttrs(0).Layer)
-                            Case "VIC_INFO", "INFO"
+                            Case InfoLayer, PipeInfoLayer
                             Case Else
                                 If UCase(oBlock.Name) <> "INFO" Then
                                     GoTo SortNext
@@ -413,7 +413,7 @@ Re:
         Dim sFileName As String
         Dim sDefault As String
         Dim sReturnedString As String
-        sFileName = WinFolder() & "ConfigBOM.ini"
+        sFileName = WinFolder() & SetupFile
         ' The 700-character buffer limits values to 699 characters. Text is cut at the first null
         ' terminator. A missing key returns the empty default.
         sReturnedString = Space(700)
@@ -425,7 +425,7 @@ Re:
         On Error Resume Next
         Dim Worked As Short
         Dim sFileName As String
-        sFileName = WinFolder() & "ConfigBOM.ini"
+        sFileName = WinFolder() & SetupFile
         Worked = OSWritePrivateProfileString(sSection, sKey, sNewKeyvalue, sFileName)
     End Sub
 
@@ -435,7 +435,7 @@ Re:
         Dim sFileName As String
         Dim sDefault As String
         Dim sReturnedString As String
-        sFileName = WinFolder() & "BOMFields.ini"
+        sFileName = WinFolder() & BomFieldsFile
         sReturnedString = Space(700)
         sDefault = ""
         Worked = OSGetPrivateProfileString(sSection, sKey, sDefault, sReturnedString, Len(sReturnedString), sFileName)
@@ -446,7 +446,7 @@ Re:
         On Error Resume Next
         Dim Worked As Short
         Dim sFileName As String
-        sFileName = WinFolder() & "BOMFields.ini"
+        sFileName = WinFolder() & BomFieldsFile
         Worked = OSWritePrivateProfileString(sSection, sKey, sNewKeyvalue, sFileName)
     End Sub
     Public Function WinFolder() As String

@@ -21,7 +21,7 @@ Module MainMod
 
 
     ''' <summary>
-    ''' XData application name under which the pipe length is stored on the info block.
+    ''' XData application name under which a pipe's parts are linked and its length is stored.
     ''' </summary>
     Public Const RegappName As String = "VicPiping"
     ''' <summary>

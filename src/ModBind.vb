@@ -69,7 +69,7 @@ Module ModBind
         Dim oData(0 To 7) As Object
 
         rcRequestCode(0) = 1001
-        oData(0) = "VicPiping"
+        oData(0) = RegappName
 
         rcRequestCode(1) = 1005
         oData(1) = sSubEnt1
@@ -94,7 +94,7 @@ Module ModBind
         Dim oData1(0 To 3) As Object
 
         oRequestCode(0) = 1001
-        oData1(0) = "VicPiping"
+        oData1(0) = RegappName
         oRequestCode(1) = 1005
         oData1(1) = sMainEnt
         oRequestCode(2) = 1000
@@ -109,7 +109,7 @@ Module ModBind
         Dim oData2(0 To 2) As Object
 
         oRequestCode1(0) = 1001
-        oData2(0) = "VicPiping"
+        oData2(0) = RegappName
         oRequestCode1(1) = 1005
         oData2(1) = sMainEnt
 
@@ -236,7 +236,7 @@ L0:
         Dim oData1(0 To 3) As Object
 
         oRequestCode(0) = 1001
-        oData1(0) = "VicPiping"
+        oData1(0) = RegappName
         oRequestCode(1) = 1005
         oData1(1) = sCylHandle
         oRequestCode(2) = 1000
@@ -323,7 +323,7 @@ L0:
         Dim oData2(0 To 2) As Object
 
         oRequestCode(0) = 1001
-        oData2(0) = "VicPiping"
+        oData2(0) = RegappName
         oRequestCode(1) = 1005
         oData2(1) = sMainEnt
 

@@ -838,9 +838,7 @@ l_Error:
 
         nDummy = 40 * 1024
         Dummy = New String(Chr(0), nDummy)
-        ' This is the same section name as BomDimensions, read from the setup file and not the
-        ' fields file.
-        tSect = "ConfigBom" & vbNullChar
+        tSect = BomDimensions & vbNullChar
         tKey = sInfoLBOMFile & vbNullChar
         nDummy = ApiGetPrivateProfileSection(tSect, _
                     Dummy, _

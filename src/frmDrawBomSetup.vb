@@ -107,7 +107,7 @@ cmdMod_Click_Error:
 		Dim oOneVar As ColumnHeader
 		Dim sIniFile As String
 
-		sIniFile = oBom.WinFolder & "BOMFields.ini"
+		sIniFile = oBom.WinFolder & BomFieldsFile
 		If IO.File.Exists(sIniFile) Then Kill(sIniFile)
 
 		oString = "[Fields]" & Environment.NewLine
@@ -120,7 +120,7 @@ cmdMod_Click_Error:
 
 		IO.File.WriteAllText(sIniFile, oString)
 
-		oColumns = GetPrivateProfileSection("Fields", sIniFile)
+		oColumns = GetPrivateProfileSection(FieldSections, sIniFile)
 
 	End Sub
 	Private Sub cmdPick_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdPick.Click
