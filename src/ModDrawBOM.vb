@@ -821,14 +821,13 @@ l_Error:
         Dim Count, T As Integer
         Dim sInfoLBOMFile As String
         Dim lsgi As System.Windows.Forms.ListViewItem
-        Dim chsum As System.Windows.Forms.ColumnHeader
 
         sInfoLBOMFile = oBom.WinFolder & SetupFile
 
         ' The form is created anew in DrawBom before this runs, so the columns are added only once
         ' per form.
-        chsum = frmDrawBomSetup.lstView.Columns.Add("Name")
-        chsum = frmDrawBomSetup.lstView.Columns.Add("Value")
+        frmDrawBomSetup.lstView.Columns.Add("Name")
+        frmDrawBomSetup.lstView.Columns.Add("Value")
 
 
         frmDrawBomSetup.lstView.Items.Clear()
