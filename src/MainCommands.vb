@@ -120,7 +120,7 @@ Public Class MainCommands
     ''' Each command calls LoadLisp first so the LISP routines are available before the work starts.
     ''' </summary>
     <CommandMethod("NewVicSettings")> _
-    Public Sub LoadLayerManager()
+    Public Sub NewVicSettings()
         Try
             LoadLisp()
             MainMod.NewVicSettings()

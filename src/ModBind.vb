@@ -131,14 +131,14 @@ Module ModBind
     Public Sub RedrawCylinder(ByRef sHandle As String, ByRef settingsForm As frmSettings)
         On Error Resume Next
 
-        Dim oCyl As Autodesk.AutoCAD.Interop.Common.AcadObject
+        Dim oInfoBlock As Autodesk.AutoCAD.Interop.Common.AcadObject
         Dim sXDataParse As String
-        oCyl = ThisDrawing.HandleToObject(sHandle)
+        oInfoBlock = ThisDrawing.HandleToObject(sHandle)
 
         ' Only block references with attributes are redrawn; anything else returns untouched.
-        If oCyl.ObjectName <> "AcDbBlockReference" Then Exit Sub
+        If oInfoBlock.ObjectName <> "AcDbBlockReference" Then Exit Sub
 
-        If Not oCyl.HasAttributes Then Exit Sub
+        If Not oInfoBlock.HasAttributes Then Exit Sub
         ' Without a length the cylinder could not be drawn again, so its parts are kept.
         If Not IsNumeric(settingsForm.txtLength.Text) Then Exit Sub
 
@@ -153,11 +153,11 @@ Module ModBind
         Dim sType As String, sSize As String, i As Short
 
 
-        oPt = oCyl.InsertionPoint
+        oPt = oInfoBlock.InsertionPoint
 
         ' An empty app name returns all xdata, so the fixed indices below assume the VicPiping
         ' group starts at index 0.
-        oCyl.GetXData("", oDataType, oXDataArray)
+        oInfoBlock.GetXData("", oDataType, oXDataArray)
 
         sXDataParse = oXDataArray(1)
         oEnt = ThisDrawing.HandleToObject(sXDataParse)

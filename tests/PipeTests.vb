@@ -25,7 +25,7 @@ Public Class PipeTests
                                                     form.txtLength.Text = "36.5"
                                                     form.cmdOK.PerformClick()
                                                 End Sub)
-        Call New MainCommands().LoadLayerManager()
+        Call New MainCommands().NewVicSettings()
         Assert.Equal({"100MM", "150MM", "200MM"}, sizes)
         Assert.Equal("50", sortCode)
         Assert.Equal(CShort(1), document.GetVariable("USERI1"))
@@ -33,11 +33,11 @@ Public Class PipeTests
         Assert.Equal(36.5, document.GetVariable("USERR2"))
 
         Dialogs.Answer("New Quaretix Pipe Data", Sub(f) f.Close())
-        Call New MainCommands().LoadLayerManager()
+        Call New MainCommands().NewVicSettings()
         Assert.Equal(CShort(0), document.GetVariable("USERI1"))
 
         Dialogs.Answer("New Quaretix Pipe Data", Sub(f) CType(f, frmSettings).cmdCancel.PerformClick())
-        Call New MainCommands().LoadLayerManager()
+        Call New MainCommands().NewVicSettings()
         Assert.Equal(CShort(0), document.GetVariable("USERI1"))
         Assert.Equal(0.0, document.GetVariable("USERR1"))
         Assert.Equal(0.0, document.GetVariable("USERR2"))
