@@ -208,7 +208,7 @@ ErrSub:
         Dim dLen As Double
         Dim dTmp As Double
         Dim objPlaceColl As SortItems
-        Dim objMaxItem As SortItem
+        Dim objFoundItem As SortItem
         Dim objOrderSortItems As SortItems
         Dim sKeySep As String
         Dim vIsTrueFalse As Boolean
@@ -267,8 +267,8 @@ ErrSub:
                             ' Blocks with identical keys collapse into one entry, and their
                             ' handles build up as a comma-separated list.
                             If InSortCollection(mySortColl, sKeySep) Then
-                                objMaxItem = mySortColl.Item(sKeySep)
-                                objMaxItem.BlockHandles = objMaxItem.BlockHandles & "," & oEnt.Handle
+                                objFoundItem = mySortColl.Item(sKeySep)
+                                objFoundItem.BlockHandles = objFoundItem.BlockHandles & "," & oEnt.Handle
                             Else
                                 mySortColl.Add(sKeySep, oEnt.Handle, avarAttrs, sSortVal, sSize, sKeySep)
                             End If

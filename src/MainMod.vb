@@ -78,12 +78,12 @@ Module MainMod
                 ThisDrawing.SetVariable("useri1", 1)
                 Dim sKey As String
                 sKey = frmSettings.lstSize.Text
-                Dim sPrompt As String
+                Dim sSizeValue As String
                 ' oSizeList maps the displayed size to a numeric value; with no mapping, the size
                 ' text itself must convert to a Double.
-                sPrompt = frmSettings.oSizeList.Item(sKey)
-                If Len(sPrompt) = 0 Then sPrompt = sKey
-                ThisDrawing.SetVariable("userr1", CDbl(sPrompt))
+                sSizeValue = frmSettings.oSizeList.Item(sKey)
+                If Len(sSizeValue) = 0 Then sSizeValue = sKey
+                ThisDrawing.SetVariable("userr1", CDbl(sSizeValue))
 
                 If Len(frmSettings.txtLength.Text) > 0 Then
                     ' A non-numeric length is ignored and userr2 stays 0.

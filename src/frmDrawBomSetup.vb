@@ -24,7 +24,7 @@ Friend Class frmDrawBomSetup
 		Dim sAttName As String
 		Dim sDesc As String
 		Dim sWidth As String
-		Dim tmpListView As ColumnHeader
+		Dim tmpColumn As ColumnHeader
 
 		On Error GoTo cmdAdd_Error
 
@@ -49,11 +49,11 @@ Friend Class frmDrawBomSetup
 
 
 		' 100 is only the on-screen pixel width. The BOM width travels in Tag.
-		tmpListView = lv.Columns.Add(sDesc, 100)
+		tmpColumn = lv.Columns.Add(sDesc, 100)
 
 		' SaveColumns writes Tag as the width and Name as the attribute name.
-		tmpListView.Tag = sWidth
-		tmpListView.Name = sAttName
+		tmpColumn.Tag = sWidth
+		tmpColumn.Name = sAttName
 
 		Exit Sub
 cmdAdd_Error:
@@ -235,39 +235,39 @@ cmdRemove_Error:
 	End Sub
 
 	Private Sub AddColumnHeaders()
-		Dim tmpListView As ColumnHeader
+		Dim tmpColumn As ColumnHeader
 
-		tmpListView = lv.Columns.Add("Qty", 100)
-		tmpListView.Tag = "1"
-		tmpListView.Name = "QUANTITY"
+		tmpColumn = lv.Columns.Add("Qty", 100)
+		tmpColumn.Tag = "1"
+		tmpColumn.Name = "QUANTITY"
 
-		tmpListView = lv.Columns.Add("Size", 100)
-		tmpListView.Tag = "1.5"
-		tmpListView.Name = "SIZE"
+		tmpColumn = lv.Columns.Add("Size", 100)
+		tmpColumn.Tag = "1.5"
+		tmpColumn.Name = "SIZE"
 
-		tmpListView = lv.Columns.Add("Description", 100)
-		tmpListView.Tag = "8"
-		tmpListView.Name = "DESC"
+		tmpColumn = lv.Columns.Add("Description", 100)
+		tmpColumn.Tag = "8"
+		tmpColumn.Name = "DESC"
 
-		tmpListView = lv.Columns.Add("End", 100)
-		tmpListView.Tag = "1.5"
-		tmpListView.Name = "ENDCOND"
+		tmpColumn = lv.Columns.Add("End", 100)
+		tmpColumn.Tag = "1.5"
+		tmpColumn.Name = "ENDCOND"
 
-		tmpListView = lv.Columns.Add("Length", 100)
-		tmpListView.Tag = "2"
-		tmpListView.Name = "PIPELENGTH"
+		tmpColumn = lv.Columns.Add("Length", 100)
+		tmpColumn.Tag = "2"
+		tmpColumn.Name = "PIPELENGTH"
 
-		tmpListView = lv.Columns.Add("SERVICE", 100)
-		tmpListView.Tag = "2"
-		tmpListView.Name = "SERVICE"
+		tmpColumn = lv.Columns.Add("SERVICE", 100)
+		tmpColumn.Tag = "2"
+		tmpColumn.Name = "SERVICE"
 
-		tmpListView = lv.Columns.Add("Code", 100)
-		tmpListView.Name = "P/N_1"
-		tmpListView.Tag = "2"
+		tmpColumn = lv.Columns.Add("Code", 100)
+		tmpColumn.Name = "P/N_1"
+		tmpColumn.Tag = "2"
 
-		tmpListView = lv.Columns.Add("Item", 100)
-		tmpListView.Name = "ITEM"
-		tmpListView.Tag = "1"
+		tmpColumn = lv.Columns.Add("Item", 100)
+		tmpColumn.Name = "ITEM"
+		tmpColumn.Tag = "1"
 
 		lv.Scrollable = True
 		' Resizes each column to fit its header text, replacing the 100-pixel width.
